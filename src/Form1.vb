@@ -318,7 +318,7 @@ Public Class Form1
             Me.Text = My.Resources.エラー件数 & ":" & CStr(ErrCounter)
             ' The error list goes to the desktop under a month-day_time stamp such as 0315_142530.
             ' A failed write is ignored.
-            Dim filePath As String = System.Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & "\WaterMark Error details" & Format(Now(), "MMdd_HHmmss") & ".txt"
+            Dim filePath As String = IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), "WaterMark Error details" & Format(Now(), "MMdd_HHmmss") & ".txt")
 
             Try
 
@@ -360,7 +360,7 @@ Public Class Form1
             If 中断指示 Then
                 Exit For
             End If
-            DirRtn(fol, WriteDir & "\" & IO.Path.GetFileName(fol))
+            DirRtn(fol, IO.Path.Combine(WriteDir, IO.Path.GetFileName(fol)))
         Next
         fils = IO.Directory.GetFiles(dirName)
         For Each fil In fils
@@ -393,7 +393,7 @@ Public Class Form1
             End If
             ' Sources that differ only in extension get the same output name when converted, so
             ' the later one in GetFiles order is the one left on disk.
-            MakeStampFile(fil, WriteDir & "\" & wfn)
+            MakeStampFile(fil, IO.Path.Combine(WriteDir, wfn))
         Next
     End Sub
     Private Sub MakeStampFile(ByVal btmPath As String, ByVal MakeFilePath As String)
