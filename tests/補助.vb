@@ -1,0 +1,61 @@
+''' <summary>
+''' テストの下ごしらえ: 作業フォルダと画像を作り、設定ファイルを Dataset1 で書き、WaterMark.exe を Mono で起動する。
+''' </summary>
+Public Module 補助
+
+    ' xunit がテストの dll を影の写しから読むので、WaterMark.exe は System.Resources.Extensions.dll と並ぶ元のフォルダで起動する。
+    Public ReadOnly 実行ファイル As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "WaterMark.exe")
+
+    ''' <summary>in と out を持つ新しい作業フォルダ。起動した WaterMark の HOME(デスクトップの親)にもなる。</summary>
+    Public Function 作業フォルダ() As String
+        Dim 作業 As String = Path.Combine(Path.GetTempPath(), "WaterMarkTest" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(作業, "in"))
+        Directory.CreateDirectory(Path.Combine(作業, "out"))
+        Return 作業
+    End Function
+
+    ''' <summary>単色の画像を書く。</summary>
+    Public Sub 画像(ファイル As String, 幅 As Integer, 高さ As Integer, 色 As Color, Optional 形式 As ImageFormat = Nothing)
+        Directory.CreateDirectory(Path.GetDirectoryName(ファイル))
+        Using b As New Bitmap(幅, 高さ), g As Graphics = Graphics.FromImage(b)
+            g.Clear(色)
+            b.Save(ファイル, If(形式, ImageFormat.Png))
+        End Using
+    End Sub
+
+    ''' <summary>作業フォルダの set.xml に設定を書く。png で保存、透かしも縮小もなしから始め、書かない項目は Nz の既定値になる。</summary>
+    Public Function 設定ファイル(作業 As String, 設定 As Action(Of DataRow)) As String
+        Dim ds As New Dataset1
+        Dim 行 As DataRow = ds.Tables("定義").Rows.Add()
+        行("画像種別") = "png"
+        行("透かしマーク指示") = False
+        行("縮小指示") = False
+        設定(行)
+        Dim ファイル As String = Path.Combine(作業, "set.xml")
+        Using w As New StreamWriter(ファイル, False, Encoding.UTF32)
+            ds.WriteXml(w)
+        End Using
+        Return ファイル
+    End Function
+
+    ''' <summary>WaterMark.exe を Mono で起動し、終わるのを待つ。</summary>
+    Public Sub 起動(作業 As String, ParamArray 引数() As String)
+        Dim psi As New ProcessStartInfo("mono", """" & 実行ファイル & """ """ & String.Join(""" """, 引数) & """")
+        psi.UseShellExecute = False
+        psi.EnvironmentVariables("HOME") = 作業
+        Using p As Process = Process.Start(psi)
+            Assert.True(p.WaitForExit(60000), "WaterMark.exe が終わらない")
+        End Using
+    End Sub
+
+    ''' <summary>設定を書き、/s /i /o /m と /jb で作業フォルダの in を out へ一括処理する。</summary>
+    Public Sub 一括実行(作業 As String, 設定 As Action(Of DataRow))
+        起動(作業, "/s" & 設定ファイル(作業, 設定), "/i" & Path.Combine(作業, "in"), "/o" & Path.Combine(作業, "out"),
+             "/m" & Path.Combine(作業, "mark.png"), "/jb")
+    End Sub
+
+    Public Function 出力(作業 As String, ファイル名 As String) As Bitmap
+        Return New Bitmap(Path.Combine(作業, "out", ファイル名))
+    End Function
+
+End Module
