@@ -58,4 +58,30 @@ Public Module 補助
         Return New Bitmap(Path.Combine(作業, "out", ファイル名))
     End Function
 
+    ''' <summary>Form1 をこのプロセスで開いて操作し、閉じる。設定はテストの出力フォルダの WaterMarkSet.xml に書かれる。</summary>
+    Public Sub 画面(操作 As Action(Of Form1))
+        Using f As New Form1
+            f.Show()
+            Application.DoEvents()
+            操作(f)
+            f.Close()
+        End Using
+    End Sub
+
+    ''' <summary>操作の間に出たメッセージボックス (Mono の MessageBoxForm) の本文を集め、ボタンの文字で押して閉じる。</summary>
+    Public Function メッセージ(操作 As Action, Optional ボタン As String = "OK") As List(Of String)
+        Dim 本文 As New List(Of String)
+        Using t As New Timer With {.Interval = 50}
+            AddHandler t.Tick, Sub()
+                                   For Each 箱 As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name = "MessageBoxForm").ToList
+                                       本文.Add(CStr(箱.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(箱)))
+                                       CType(箱.Controls.Cast(Of Control).First(Function(c) c.Text = ボタン), Button).PerformClick()
+                                   Next
+                               End Sub
+            t.Start()
+            操作()
+        End Using
+        Return 本文
+    End Function
+
 End Module
