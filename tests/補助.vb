@@ -1,6 +1,8 @@
 ''' <summary>
 ''' テストの下ごしらえ: 作業フォルダと画像を作り、設定ファイルを Dataset1 で書き、WaterMark.exe を Mono で起動する。
 ''' </summary>
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Module 補助
 
     ' xunit がテストの dll を影の写しから読むので、WaterMark.exe は System.Resources.Extensions.dll と並ぶ元のフォルダで起動する。
@@ -23,19 +25,26 @@ Public Module 補助
         End Using
     End Sub
 
-    ''' <summary>作業フォルダの set.xml に設定を書く。png で保存、透かしも縮小もなしから始め、書かない項目は Nz の既定値になる。</summary>
-    Public Function 設定ファイル(作業 As String, 設定 As Action(Of DataRow)) As String
+    ''' <summary>設定ファイルを書く。png で保存、透かしも縮小もなしから始め、書かない項目は Nz の既定値になる。</summary>
+    Public Function 設定ファイル(ファイル As String, 設定 As Action(Of DataRow)) As String
         Dim ds As New Dataset1
         Dim 行 As DataRow = ds.Tables("定義").Rows.Add()
         行("画像種別") = "png"
         行("透かしマーク指示") = False
         行("縮小指示") = False
         設定(行)
-        Dim ファイル As String = Path.Combine(作業, "set.xml")
         Using w As New StreamWriter(ファイル, False, Encoding.UTF32)
             ds.WriteXml(w)
         End Using
         Return ファイル
+    End Function
+
+    Public Function 設定を読む(ファイル As String) As DataRow
+        Dim ds As New Dataset1
+        Using r As New StreamReader(ファイル, Encoding.UTF32)
+            ds.ReadXml(r)
+        End Using
+        Return ds.Tables("定義").Rows(0)
     End Function
 
     ''' <summary>WaterMark.exe を Mono で起動し、終わるのを待つ。</summary>
@@ -50,7 +59,7 @@ Public Module 補助
 
     ''' <summary>設定を書き、/s /i /o /m と /jb で作業フォルダの in を out へ一括処理する。</summary>
     Public Sub 一括実行(作業 As String, 設定 As Action(Of DataRow))
-        起動(作業, "/s" & 設定ファイル(作業, 設定), "/i" & Path.Combine(作業, "in"), "/o" & Path.Combine(作業, "out"),
+        起動(作業, "/s" & 設定ファイル(Path.Combine(作業, "set.xml"), 設定), "/i" & Path.Combine(作業, "in"), "/o" & Path.Combine(作業, "out"),
              "/m" & Path.Combine(作業, "mark.png"), "/jb")
     End Sub
 
@@ -58,8 +67,12 @@ Public Module 補助
         Return New Bitmap(Path.Combine(作業, "out", ファイル名))
     End Function
 
-    ''' <summary>Form1 をこのプロセスで開いて操作し、閉じる。設定はテストの出力フォルダの WaterMarkSet.xml に書かれる。</summary>
-    Public Sub 画面(操作 As Action(Of Form1))
+    ' このプロセスの Form1 は設定ファイルを WaterMark.exe の影の写しの横に置く。
+    Public ReadOnly 設定xml As String = Path.Combine(Path.GetDirectoryName(GetType(Dataset1).Assembly.Location), "WaterMarkSet.xml")
+
+    ''' <summary>Form1 をこのプロセスで開いて操作し、閉じる。WaterMarkSet.xml は消してから開くので Nz の既定値から始まる。</summary>
+    Public Sub 画面(操作 As Action(Of Form1), Optional 設定を消す As Boolean = True)
+        If 設定を消す Then File.Delete(設定xml)
         Using f As New Form1
             f.Show()
             Application.DoEvents()
@@ -68,20 +81,36 @@ Public Module 補助
         End Using
     End Sub
 
-    ''' <summary>操作の間に出たメッセージボックス (Mono の MessageBoxForm) の本文を集め、ボタンの文字で押して閉じる。</summary>
-    Public Function メッセージ(操作 As Action, Optional ボタン As String = "OK") As List(Of String)
-        Dim 本文 As New List(Of String)
+    ''' <summary>操作の間に開いたダイアログ (Mono では Form) ごとに 応答 を呼ぶ。応答 はダイアログを閉じる。</summary>
+    Public Sub ダイアログ(操作 As Action, 応答 As Action(Of Form))
         Using t As New Timer With {.Interval = 50}
             AddHandler t.Tick, Sub()
-                                   For Each 箱 As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name = "MessageBoxForm").ToList
-                                       本文.Add(CStr(箱.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(箱)))
-                                       CType(箱.Controls.Cast(Of Control).First(Function(c) c.Text = ボタン), Button).PerformClick()
+                                   For Each 箱 As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.Visible).ToList
+                                       応答(箱)
                                    Next
                                End Sub
             t.Start()
             操作()
         End Using
+    End Sub
+
+    Public Sub 押す(箱 As Form, 文字 As String)
+        CType(箱.Controls.Cast(Of Control).First(Function(c) c.Text = 文字), Button).PerformClick()
+    End Sub
+
+    ''' <summary>操作の間に出たメッセージボックス (Mono の MessageBoxForm) の本文を集め、ボタンの文字で押して閉じる。</summary>
+    Public Function メッセージ(操作 As Action, Optional ボタン As String = "OK") As List(Of String)
+        Dim 本文 As New List(Of String)
+        ダイアログ(操作, Sub(箱)
+                           本文.Add(CStr(箱.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(箱)))
+                           押す(箱, ボタン)
+                       End Sub)
         Return 本文
     End Function
+
+    ''' <summary>人がクリックやドロップをしたときのように、部品の保護されたイベントメソッドを呼ぶ。</summary>
+    Public Sub 発生(部品 As Object, メソッド As String, 引数 As EventArgs)
+        部品.GetType.GetMethod(メソッド, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(部品, {引数})
+    End Sub
 
 End Module

@@ -17,11 +17,7 @@ Public Class 起動テスト
             Assert.Equal(Color.Blue.ToArgb, b.GetPixel(100, 50).ToArgb)
             Assert.Equal(Color.Red.ToArgb, b.GetPixel(5, 5).ToArgb)
         End Using
-        Dim 保存 As New Dataset1
-        Using r As New StreamReader(Path.Combine(作業, "set.xml"), Encoding.UTF32)
-            保存.ReadXml(r)
-        End Using
-        Assert.Equal(Path.Combine(作業, "in"), 保存.Tables("定義").Rows(0)("ReadFolder"))
+        Assert.Equal(Path.Combine(作業, "in"), 設定を読む(Path.Combine(作業, "set.xml"))("ReadFolder"))
     End Sub
 
 End Class
