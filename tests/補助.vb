@@ -1,8 +1,9 @@
+' 画面のテストはどれも同じ WaterMarkSet.xml と Windows Forms を使うので、テストは一つずつ走らせる。
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' テストの下ごしらえ: 作業フォルダと画像を作り、設定ファイルを Dataset1 で書き、WaterMark.exe を Mono で起動する。
 ''' </summary>
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 Public Module 補助
 
     ' xunit がテストの dll を影の写しから読むので、WaterMark.exe は System.Resources.Extensions.dll と並ぶ元のフォルダで起動する。
