@@ -71,14 +71,7 @@ Public Class 一括処理テスト
     Public Sub 縮小は枠型と拡大拒否のとおりの大きさになり補間方法で描かれる(枠型 As Form1.枠型, 枠 As Integer, 拡大拒否 As Boolean, 幅 As Integer, 高さ As Integer)
         Dim 作業 As String = 作業フォルダ()
         ' 1 画素おきの縦縞。最近傍補間なら縮めても広げても黒か白の画素だけが残る。
-        Using b As New Bitmap(300, 400)
-            For x As Integer = 0 To 299
-                For y As Integer = 0 To 399
-                    b.SetPixel(x, y, If(x Mod 2 = 0, Color.Black, Color.White))
-                Next
-            Next
-            b.Save(Path.Combine(作業, "in", "a.png"), ImageFormat.Png)
-        End Using
+        画像(Path.Combine(作業, "in", "a.png"), 300, 400, Function(x, y) If(x Mod 2 = 0, Color.Black, Color.White))
 
         一括実行(作業, Sub(行)
                         行("縮小指示") = True
@@ -99,14 +92,7 @@ Public Class 一括処理テスト
     <Fact>
     Public Sub 出力画像種別の形式で保存しjpgは品質を使う()
         Dim 作業 As String = 作業フォルダ()
-        Using b As New Bitmap(100, 100)
-            For x As Integer = 0 To 99
-                For y As Integer = 0 To 99
-                    b.SetPixel(x, y, Color.FromArgb((x * 37 + y * 11) Mod 256, (x * y) Mod 256, (x + y * 53) Mod 256))
-                Next
-            Next
-            b.Save(Path.Combine(作業, "in", "a.png"), ImageFormat.Png)
-        End Using
+        画像(Path.Combine(作業, "in", "a.png"), 100, 100, Function(x, y) Color.FromArgb((x * 37 + y * 11) Mod 256, (x * y) Mod 256, (x + y * 53) Mod 256))
         Dim 形式 As New Dictionary(Of String, ImageFormat) From {
             {"jpg", ImageFormat.Jpeg}, {"gif", ImageFormat.Gif}, {"bmp", ImageFormat.Bmp}, {"tif", ImageFormat.Tiff}, {"png", ImageFormat.Png}}
         For Each 種別 As String In 形式.Keys

@@ -19,9 +19,18 @@ Public Module 補助
 
     ''' <summary>単色の画像を書く。</summary>
     Public Sub 画像(ファイル As String, 幅 As Integer, 高さ As Integer, 色 As Color, Optional 形式 As ImageFormat = Nothing)
+        画像(ファイル, 幅, 高さ, Function(x, y) 色, 形式)
+    End Sub
+
+    ''' <summary>画素ごとの色を 色(x, y) で決めた画像を書く。</summary>
+    Public Sub 画像(ファイル As String, 幅 As Integer, 高さ As Integer, 色 As Func(Of Integer, Integer, Color), Optional 形式 As ImageFormat = Nothing)
         Directory.CreateDirectory(Path.GetDirectoryName(ファイル))
-        Using b As New Bitmap(幅, 高さ), g As Graphics = Graphics.FromImage(b)
-            g.Clear(色)
+        Using b As New Bitmap(幅, 高さ)
+            For x As Integer = 0 To 幅 - 1
+                For y As Integer = 0 To 高さ - 1
+                    b.SetPixel(x, y, 色(x, y))
+                Next
+            Next
             b.Save(ファイル, If(形式, ImageFormat.Png))
         End Using
     End Sub
