@@ -403,7 +403,7 @@ Public Class Form1
         Dim btm As Bitmap
 
         Try
-            ' A Bitmap opened from a path keeps the file locked until btm.Dispose at the end.
+            ' A Bitmap opened from a path keeps the file locked until it is disposed.
             btm = New Bitmap(btmPath)
 
         Catch ex As Exception
@@ -423,7 +423,8 @@ Public Class Form1
             btm = New Bitmap(wx, wy)
             g = Graphics.FromImage(btm)
             g.DrawImage(btm2, 0, 0, wx, wy)
-
+            g.Dispose()
+            btm2.Dispose()
         End If
         Dim mag As Double
         ' The preview fits a 120-pixel frame using the chosen frame type. With the default type,
@@ -431,7 +432,8 @@ Public Class Form1
         mag = 縮小率計算(wx, wy, 120)
         Dim imOut As Image
 
-        imOut = btm.GetThumbnailImage(wx * mag, wy * mag, Nothing, New System.IntPtr)
+        ' A side that rounds to 0, as on a 600x2 picture, is kept at 1 pixel.
+        imOut = btm.GetThumbnailImage(Math.Max(1, wx * mag), Math.Max(1, wy * mag), Nothing, New System.IntPtr)
 
         PictureBox2.Image = imOut
         PictureBox2.Refresh()
@@ -519,8 +521,8 @@ Public Class Form1
         End If
         Dim btmNew As Bitmap
         If mag <> 1.0 Then
-            cx = CInt(cx * mag)
-            cy = CInt(cy * mag)
+            cx = Math.Max(1, CInt(cx * mag))
+            cy = Math.Max(1, CInt(cy * mag))
 
             ' btm already carries the mark, so the mark shrinks together with the picture.
             btmNew = New Bitmap(cx, cy)
@@ -534,53 +536,59 @@ Public Class Form1
         Else
             btmNew = Nothing
         End If
-        If 画像種別 = "jpg" Then
-            Dim eps As New System.Drawing.Imaging.EncoderParameters(1)
-            Dim ep As New System.Drawing.Imaging.EncoderParameter( _
-                System.Drawing.Imaging.Encoder.Quality, jpg品質)
-            eps.Param(0) = ep
-            Dim ici As System.Drawing.Imaging.ImageCodecInfo
+        ' A save that fails, e.g. on a target that is in use, is logged and the run goes on.
+        Try
+            If 画像種別 = "jpg" Then
+                Dim eps As New System.Drawing.Imaging.EncoderParameters(1)
+                Dim ep As New System.Drawing.Imaging.EncoderParameter( _
+                    System.Drawing.Imaging.Encoder.Quality, jpg品質)
+                eps.Param(0) = ep
+                Dim ici As System.Drawing.Imaging.ImageCodecInfo
 
-            ' The JPEG encoder is found by MIME type so the quality parameter can be passed.
-            For Each ici In System.Drawing.Imaging.ImageCodecInfo.GetImageEncoders()
-                If ici.MimeType = "image/jpeg" Then
+                ' The JPEG encoder is found by MIME type so the quality parameter can be passed.
+                For Each ici In System.Drawing.Imaging.ImageCodecInfo.GetImageEncoders()
+                    If ici.MimeType = "image/jpeg" Then
 
-                    If mag = 1.0 Then
-                        btm.Save(MakeFilePath, ici, eps)
-                    Else
-                        btmNew.Save(MakeFilePath, ici, eps)
+                        If mag = 1.0 Then
+                            btm.Save(MakeFilePath, ici, eps)
+                        Else
+                            btmNew.Save(MakeFilePath, ici, eps)
+                        End If
+                        Exit For
                     End If
-                    Exit For
-                End If
-            Next
-        Else
-            Dim inf As ImageFormat
+                Next
+            Else
+                Dim inf As ImageFormat
 
-            Select Case 画像種別
-                Case "bmp"
-                    inf = ImageFormat.Bmp
-                Case "gif"
-                    inf = ImageFormat.Gif
-                Case "tif"
-                    inf = ImageFormat.Tiff
-                Case "png"
-                    inf = ImageFormat.Png
-                ' Any other type text leaves inf as Nothing, and the file is skipped without an
-                ' error entry.
-                Case Else
-                    inf = Nothing
-            End Select
-            If Not IsNothing(inf) Then
-                If mag = 1.0 Then
-                    btm.Save(MakeFilePath, inf)
-                Else
-                    btmNew.Save(MakeFilePath, inf)
+                Select Case 画像種別
+                    Case "bmp"
+                        inf = ImageFormat.Bmp
+                    Case "gif"
+                        inf = ImageFormat.Gif
+                    Case "tif"
+                        inf = ImageFormat.Tiff
+                    Case "png"
+                        inf = ImageFormat.Png
+                    ' Any other type text leaves inf as Nothing, and the file is skipped without an
+                    ' error entry.
+                    Case Else
+                        inf = Nothing
+                End Select
+                If Not IsNothing(inf) Then
+                    If mag = 1.0 Then
+                        btm.Save(MakeFilePath, inf)
+                    Else
+                        btmNew.Save(MakeFilePath, inf)
+
+                    End If
 
                 End If
 
             End If
-
-        End If
+        Catch ex As Exception
+            ErrMsgString.Append("save failure:" & MakeFilePath & vbNewLine & ex.Message & vbNewLine)
+            ErrCounter = ErrCounter + 1
+        End Try
 
         btm.Dispose()
         ' btmNew exists only when the factor is not 1.

@@ -22,6 +22,8 @@ Public Class 一括処理テスト
         画像(Path.Combine(入力, "sub", "deep", "b.tiff"), 40, 20, Color.White, ImageFormat.Tiff)
         画像(Path.Combine(入力, "sub", "e.gif"), 40, 20, Color.White, ImageFormat.Gif)
         File.WriteAllText(Path.Combine(入力, "c.txt"), "画像ではない")
+        ' 細い画像は見本でも縮小でも 1 画素の高さに丸められる。
+        画像(Path.Combine(入力, "line.png"), 600, 2, Color.White)
         画像(Path.Combine(作業, "mark.png"), 20, 10, Color.Blue)
 
         一括実行(作業, Sub(行)
@@ -29,11 +31,16 @@ Public Class 一括処理テスト
                         行("透かしマーク指示") = True
                         行("マーク位置ix") = Form1.方位.中央
                         行("マークサイズ率") = 50
+                        行("縮小指示") = True
+                        行("縮小枠") = 40
                     End Sub)
 
         Dim 出力先 As String = Path.Combine(作業, "out")
         Dim 保存 = Directory.GetFiles(出力先, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(出力先.Length + 1)).OrderBy(Function(f) f)
-        Assert.Equal({"a.jpeg", "d.jpg", Path.Combine("sub", "deep", "b.jpg"), Path.Combine("sub", "e.jpg")}, 保存)
+        Assert.Equal({"a.jpeg", "d.jpg", "line.jpg", Path.Combine("sub", "deep", "b.jpg"), Path.Combine("sub", "e.jpg")}, 保存)
+        Using b As Bitmap = 出力(作業, "line.jpg")
+            Assert.Equal(New Size(40, 1), b.Size)
+        End Using
         Using b As Bitmap = 出力(作業, Path.Combine("sub", "e.jpg"))
             Assert.InRange(b.GetPixel(20, 10).B - b.GetPixel(20, 10).R, 200, 255)
         End Using
@@ -153,11 +160,14 @@ Public Class 一括処理テスト
     End Sub
 
     <Fact>
-    Public Sub 読めない画像はデスクトップのエラーファイルに書き残りを処理する()
+    Public Sub 読めない画像と保存できない画像はデスクトップのエラーファイルに書き残りを処理する()
         Dim 作業 As String = 作業フォルダ()
         Dim 壊れ As String = Path.Combine(作業, "in", "bad.jpg")
         File.WriteAllText(壊れ, "画像ではない")
         画像(Path.Combine(作業, "in", "good.png"), 10, 10, Color.Red)
+        ' 保存先の out/sub/p.png はフォルダ p.png を写したフォルダなので、p.gif の保存は失敗する。
+        Directory.CreateDirectory(Path.Combine(作業, "in", "sub", "p.png"))
+        画像(Path.Combine(作業, "in", "sub", "p.gif"), 10, 10, Color.Red, ImageFormat.Gif)
         Directory.CreateDirectory(Path.Combine(作業, "Desktop"))
 
         一括実行(作業, Sub(行)
@@ -166,7 +176,9 @@ Public Class 一括処理テスト
         Assert.True(File.Exists(Path.Combine(作業, "out", "good.png")))
         Dim エラー As String = Assert.Single(Directory.GetFiles(Path.Combine(作業, "Desktop"), "WaterMark Error details*.txt"))
         Assert.Matches("WaterMark Error details\d{4}_\d{6}\.txt$", エラー)
-        Assert.Equal("異常画像:" & 壊れ & vbNewLine, File.ReadAllText(エラー))
+        ' 保存の失敗は保存先と例外の 1 行のメッセージで、サブフォルダが先に処理される。
+        Assert.Matches("^" & RegularExpressions.Regex.Escape("save failure:" & Path.Combine(作業, "out", "sub", "p.png") & vbNewLine) & ".+" &
+                       RegularExpressions.Regex.Escape(vbNewLine & "異常画像:" & 壊れ & vbNewLine) & "$", File.ReadAllText(エラー))
     End Sub
 
 End Class
