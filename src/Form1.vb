@@ -28,8 +28,8 @@ Public Class Form1
     Dim 画像種別 As String
     Dim 実行種別 As String = ""
     ''' <summary>
-    ''' SelectedIndex of ComboBox縮小枠型 is read as this order. 縮小率計算 tests the literals 1, 2 and 3, so
-    ''' reordering either side changes the frame rule.
+    ''' SelectedIndex of ComboBox縮小枠型 is read as this order, so its members must follow the combo
+    ''' box items.
     ''' </summary>
     Enum 枠型
         正方形内
@@ -620,11 +620,11 @@ Public Class Form1
     Private Function 縮小率計算(ByVal x As Integer, ByVal y As Integer, ByVal 枠幅 As Integer) As Double
         Dim wari As Double
         Select Case 縮小枠型ix
-            Case 1
+            Case 枠型.横幅指定
                 wari = 枠幅 / x
-            Case 2
+            Case 枠型.縦幅指定
                 wari = 枠幅 / y
-            Case 3
+            Case 枠型.対角線長
                 ' The frame length is divided by the picture's diagonal. A 1000 frame on 4000x3000
                 ' (diagonal 5000) gives 0.2, or 800x600. x * x + y * y is Integer arithmetic and
                 ' must stay within Integer range.
