@@ -53,7 +53,7 @@ Public Class Form1
         中央
     End Enum
     ''' <summary>
-    ''' get補完種別 maps ComboBox補間方法.SelectedIndex through this order. An index with no member gives
+    ''' get補間種別 maps ComboBox補間方法.SelectedIndex through this order. An index with no member gives
     ''' Default.
     ''' </summary>
     Enum 補間
@@ -494,7 +494,7 @@ Public Class Form1
                         pos_y = wy - cy
 
                 End Select
-                g.InterpolationMode = get補完種別()
+                g.InterpolationMode = get補間種別()
                 g.DrawImage(btmMK, _
                         New Rectangle(pos_x, pos_y, cx, cy), _
                         0, 0, mx, my2, _
@@ -529,7 +529,7 @@ Public Class Form1
 
             g = Graphics.FromImage(btmNew)
 
-            g.InterpolationMode = get補完種別()
+            g.InterpolationMode = get補間種別()
             g.DrawImage(btm, 0, 0, cx, cy)
             g.Dispose()
 
@@ -596,7 +596,7 @@ Public Class Form1
 
     End Sub
 
-    Private Function get補完種別() As InterpolationMode
+    Private Function get補間種別() As InterpolationMode
         Select Case 補間方法ix
             Case 補間.Low
                 Return InterpolationMode.Low
