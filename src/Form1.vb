@@ -348,12 +348,12 @@ Public Class Form1
 
         Dim fol As String
         Dim fils() As String
-        Dim fils2() As String
+        Dim fols() As String
         Dim 種別 As String
         Dim fil As String
         Dim wfn As String
-        fils2 = IO.Directory.GetDirectories(dirName)
-        For Each fol In fils2
+        fols = IO.Directory.GetDirectories(dirName)
+        For Each fol In fols
             ' DoEvents lets Form1_Closing run during the batch and set 中断指示. Every recursion level
             ' checks the flag, so an abort unwinds the whole tree.
             Application.DoEvents()
