@@ -200,7 +200,7 @@ Public Class Form1
         ' A name without a backslash is taken from the executable's folder; any other path is used
         ' as given.
         If 設定xml.IndexOf("\") < 0 Then
-            設定xml = IO.Path.Combine(My.Application.Info.DirectoryPath.ToString(), 設定xml)
+            設定xml = IO.Path.Combine(My.Application.Info.DirectoryPath, 設定xml)
         End If
         If IO.File.Exists(設定xml) Then
             ' Read and write both use UTF-32, and they must stay alike.
@@ -210,10 +210,9 @@ Public Class Form1
             End Using
         Else
             Me.Text = My.Resources.設定ファイル & ":" & 設定xml & "  " & My.Resources.が存在しません
-            Dim Z定義 As DataTable = Dataset11.Tables("定義")
             ' A fresh, empty row is added so Rows(0) exists. Its DBNull fields are replaced by the
             ' Nz defaults.
-            Z定義.Rows.Add()
+            Dataset11.Tables("定義").Rows.Add()
         End If
 
         Dataset11.AcceptChanges()
@@ -449,7 +448,7 @@ Public Class Form1
 
             ' Only the alpha row is scaled, so each mark pixel keeps its colour and its opacity is
             ' multiplied by 表示率. At 0.5 an opaque pixel becomes half transparent.
-            cm.Matrix33 = CType(表示率, Single)
+            cm.Matrix33 = 表示率
 
             cm.Matrix44 = 1.0F
 
