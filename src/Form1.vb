@@ -373,7 +373,7 @@ Public Class Form1
             ' Extension aliases are folded to the names used in the type check and in the output
             ' type comparison. Files of any other type are ignored.
             Select Case 種別
-                Case "jpeg", "jpe", "jpif"
+                Case "jpeg", "jpe", "jfif"
                     種別 = "jpg"
                 Case "tiff"
                     種別 = "tif"

@@ -17,7 +17,7 @@ Public Class 一括処理テスト
     Public Sub フォルダ構成を写し画像だけを種別の名前で保存しGIFにも透かしを入れる()
         Dim 作業 As String = 作業フォルダ()
         Dim 入力 As String = Path.Combine(作業, "in")
-        画像(Path.Combine(入力, "a.jpeg"), 40, 20, Color.White, ImageFormat.Jpeg)
+        画像(Path.Combine(入力, "a.jfif"), 40, 20, Color.White, ImageFormat.Jpeg)
         画像(Path.Combine(入力, "d.png"), 40, 20, Color.White)
         画像(Path.Combine(入力, "sub", "deep", "b.tiff"), 40, 20, Color.White, ImageFormat.Tiff)
         画像(Path.Combine(入力, "sub", "e.gif"), 40, 20, Color.White, ImageFormat.Gif)
@@ -37,7 +37,7 @@ Public Class 一括処理テスト
 
         Dim 出力先 As String = Path.Combine(作業, "out")
         Dim 保存 = Directory.GetFiles(出力先, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(出力先.Length + 1)).OrderBy(Function(f) f)
-        Assert.Equal({"a.jpeg", "d.jpg", "line.jpg", Path.Combine("sub", "deep", "b.jpg"), Path.Combine("sub", "e.jpg")}, 保存)
+        Assert.Equal({"a.jfif", "d.jpg", "line.jpg", Path.Combine("sub", "deep", "b.jpg"), Path.Combine("sub", "e.jpg")}, 保存)
         Using b As Bitmap = 出力(作業, "line.jpg")
             Assert.Equal(New Size(40, 1), b.Size)
         End Using
