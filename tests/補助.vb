@@ -91,17 +91,27 @@ Public Module 補助
         End Using
     End Sub
 
-    ''' <summary>操作の間に開いたダイアログ (Mono では Form) ごとに 応答 を呼ぶ。応答 はダイアログを閉じる。</summary>
+    ''' <summary>
+    ''' 操作の間に開いたダイアログ (Mono では Form) ごとに 応答 を呼ぶ。応答 はダイアログを閉じる。
+    ''' 応答 が失敗したダイアログは閉じてから失敗を伝える。Mono では開いたままのダイアログが後のテストを止める。
+    ''' </summary>
     Public Sub ダイアログ(操作 As Action, 応答 As Action(Of Form))
+        Dim 失敗 As Exception = Nothing
         Using t As New Timer With {.Interval = 50}
             AddHandler t.Tick, Sub()
                                    For Each 箱 As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.Visible).ToList
-                                       応答(箱)
+                                       Try
+                                           応答(箱)
+                                       Catch ex As Exception
+                                           失敗 = ex
+                                           箱.Close()
+                                       End Try
                                    Next
                                End Sub
             t.Start()
             操作()
         End Using
+        If 失敗 IsNot Nothing Then Throw 失敗
     End Sub
 
     Public Sub 押す(箱 As Form, 文字 As String)
